@@ -212,6 +212,10 @@ Public Class Form1
         Form2.Show()
     End Sub
 
+    Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
+        Application.Exit()
+    End Sub
+
     Private Sub Timer3_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer3.Tick
 
         Dim mynow As Date = DateTime.Now
@@ -259,9 +263,9 @@ Public Class Form1
         'stop timer
         Timer1.Stop()
         ' Timer1 is stopped first so each dial gets a single check; the ping waits up to 1000 ms.
-        If My.Computer.Network.Ping("203.0.113.10", 1000) = True Then
+        If My.Computer.Network.Ping(My.Settings.ServerAddress, 1000) = True Then
             Dialog1.statustext.AppendText(Environment.NewLine + "VPN Connected")
-            MapNetworkDrive("203.0.113.10", custnum)
+            MapNetworkDrive(My.Settings.ServerAddress, custnum)
         Else
             Threading.Thread.Sleep(3000)
             startbackup()
@@ -291,7 +295,7 @@ Public Class Form1
 
 
         InfoNetUse.Arguments = String.Format("use x: {0} /USER:{1} {2}", _
-                                             QuoteArgument("\\203.0.113.10\" & custnum), _
+                                             QuoteArgument("\\" & My.Settings.ServerAddress & "\" & custnum), _
                                              QuoteArgument(custnum), _
                                              QuoteArgument(custpass))
 
@@ -307,7 +311,7 @@ Public Class Form1
         If Directory.Exists("x:\") = True Then
             uploadnow()
         Else
-            MapNetworkDrive("203.0.113.10", custnum)
+            MapNetworkDrive(My.Settings.ServerAddress, custnum)
         End If
 
     End Sub

@@ -52,7 +52,7 @@ Public Class TrayApplicationManager
         Dim data As String
 
         ' Create the web request 
-        address = New Uri("http://www.ipreporter.example/myip.php")
+        address = New Uri(My.Settings.IpPage)
 
         ' Create the request 
         request = DirectCast(WebRequest.Create(address), HttpWebRequest)
@@ -92,7 +92,7 @@ Public Class TrayApplicationManager
         Dim data As String
 
         ' Create the web request 
-        address = New Uri("http://www.ipreporter.example/myip.php")
+        address = New Uri(My.Settings.IpPage)
 
         ' Create the request 
         request = DirectCast(WebRequest.Create(address), HttpWebRequest)
@@ -122,7 +122,7 @@ Public Class TrayApplicationManager
             Dim MyMailMessage As New MailMessage
             SmtpMail.Credentials = New Net.NetworkCredential("autosender@mailer.example", "YOUR_PASSWORD")
             SmtpMail.Port = 587
-            SmtpMail.Host = "smtp.gmail.com"
+            SmtpMail.Host = My.Settings.SmtpHost
             MyMailMessage = New System.Net.Mail.MailMessage
             MyMailMessage.From = New System.Net.Mail.MailAddress("autosender@mailer.example")
             MyMailMessage.To.Add("ipreporter@reports.example")
