@@ -100,6 +100,8 @@ Public Class Form1
     ''' Day and time joined with a space, e.g. "Monday 14:05", which Timer3 compares with the clock.
     ''' </summary>
     Dim timetobackup As String
+    Dim laststart As String
+    Dim maptries As Integer
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
         startbackup()
     End Sub
@@ -222,7 +224,9 @@ Public Class Form1
         Dim format As String = "dddddd HH:mm"
         ' "dddddd" gives the full day name, so bday "Monday" and btime "14:05" match at "Monday
         ' 14:05"; btime needs the two-digit 24-hour form.
-        If mynow.ToString(format) = timetobackup Then
+        ' laststart keeps a backup from starting twice in the same minute.
+        If mynow.ToString(format) = timetobackup And mynow.ToString("yyyy-MM-dd HH:mm") <> laststart Then
+            laststart = mynow.ToString("yyyy-MM-dd HH:mm")
             startbackup()
         End If
 
@@ -245,7 +249,7 @@ Public Class Form1
 
         Dim p1 As New Process()
         Dim mycmds As String
-        mycmds = "/c rasdial.exe bhsbackup Vpnconnect YOUR_VPN_PASSWORD"
+        mycmds = "/c rasdial.exe bhsbackup " & My.Settings.VpnUser & " " & My.Settings.VpnPassword
 
 
         p1.StartInfo.FileName = "cmd.exe"
@@ -265,6 +269,7 @@ Public Class Form1
         ' Timer1 is stopped first so each dial gets a single check; the ping waits up to 1000 ms.
         If My.Computer.Network.Ping(My.Settings.ServerAddress, 1000) = True Then
             Dialog1.statustext.AppendText(Environment.NewLine + "VPN Connected")
+            maptries = 0
             MapNetworkDrive(My.Settings.ServerAddress, custnum)
         Else
             Threading.Thread.Sleep(3000)
@@ -291,6 +296,7 @@ Public Class Form1
         '=========================================================================
         ' Initialize new instance of ProcessStartInfo and store "Net" location as
         ' defined by Environment.SystemDirectory.
+        maptries += 1
         Dim InfoNetUse As New ProcessStartInfo(Environment.SystemDirectory & "\net.exe")
 
 
@@ -305,13 +311,16 @@ Public Class Form1
         Dialog1.statustext.AppendText(Environment.NewLine + "Mapping Path")
         ' net use is not awaited, so this sleep gives it 10 seconds before x:\ is tested; if x:\
         ' is still missing the method calls itself, starting net use again and blocking another 10
-        ' seconds.
+        ' seconds, up to three tries; then the VPN is torn down.
         Threading.Thread.Sleep(10000)
         'check have a drive mapped.
         If Directory.Exists("x:\") = True Then
             uploadnow()
-        Else
+        ElseIf maptries < 3 Then
             MapNetworkDrive(My.Settings.ServerAddress, custnum)
+        Else
+            Dialog1.statustext.AppendText(Environment.NewLine + "Mapping Failed")
+            Timer2.Start()
         End If
 
     End Sub
@@ -335,7 +344,7 @@ Public Class Form1
                 ' "x:\C\Data\", and the trailing backslash tells xcopy the target is a directory.
                 r1path = lfile.Remove(1, 1)
                 r1path = "x:\" + r1path + "\"
-                MsgBox(r1path)
+                Dialog1.statustext.AppendText(Environment.NewLine + r1path)
                 Dialog1.statustext.AppendText(Environment.NewLine + "Copying " & lfile)
                 srce = lfile
                 dest = r1path

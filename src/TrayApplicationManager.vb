@@ -85,6 +85,7 @@ Public Class TrayApplicationManager
         ' sent.
         If sendto = "" Then Exit Sub
         tcount = 0
+        Try
         Dim request As HttpWebRequest
         Dim response As HttpWebResponse = Nothing
         Dim reader As StreamReader
@@ -114,13 +115,12 @@ Public Class TrayApplicationManager
         Dim lip As String
         lip = GetIP()
         If mylipold = lip Then Exit Sub
-        Try
             ' The address is stored before sending, so a failed send is not retried until the
             ' address changes again.
             mylipold = lip
             Dim SmtpMail As New SmtpClient
             Dim MyMailMessage As New MailMessage
-            SmtpMail.Credentials = New Net.NetworkCredential("autosender@mailer.example", "YOUR_PASSWORD")
+            SmtpMail.Credentials = New Net.NetworkCredential(My.Settings.SmtpUser, My.Settings.SmtpPassword)
             SmtpMail.Port = 587
             SmtpMail.Host = My.Settings.SmtpHost
             MyMailMessage = New System.Net.Mail.MailMessage

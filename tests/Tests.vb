@@ -120,8 +120,18 @@ Module Tests
             tray.sendit.PerformClick()
             tray.Timer1_Tick(Nothing, Nothing)
             Check(Mails().Length = before + 1, "same address not mailed again")
+            Check(messages.Count = 0, String.Join(";", messages))
+            ' With the IP page down the check fails into a message box, not out of the timer.
+            My.MySettings.Default("IpPage") = "http://127.0.0.1:1/myip.php"
+            tray.sendit.PerformClick()
+            Try
+                tray.Timer1_Tick(Nothing, Nothing)
+            Finally
+                My.MySettings.Default("IpPage") = "http://127.0.0.1:8080/myip.php"
+            End Try
+            Pump(2, Function() messages.Count > 0)
+            Check(messages.Count = 1 AndAlso Mails().Length = before + 1, "failed check shown")
         End Using
-        Check(messages.Count = 0, String.Join(";", messages))
     End Sub
 
     Sub TestNoRecipientSendsNothing()
@@ -176,5 +186,19 @@ Module Tests
         Dim status = My.MyProject.Forms.Dialog1.statustext.Text
         Check(status.Contains("VPN Connected") AndAlso status.Contains("Mapping Path") AndAlso status.Contains("Copying " & sources(1)), status)
         Check(Not Directory.Exists("x:\") AndAlso Not File.Exists("bhsbackup.vpn"), "x: unmapped and VPN hung up")
+        Check(messages.Count = 0, "no message box stops the backup: " & String.Join(";", messages))
+    End Sub
+
+    Sub TestScheduledBackupStartsOncePerMinute()
+        Dim backup As New Form1
+        backup.Show()
+        Dim tick = GetType(Form1).GetMethod("Timer3_Tick", BindingFlags.Instance Or BindingFlags.NonPublic)
+        GetType(Form1).GetField("timetobackup", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(backup, Now.ToString("dddddd HH:mm"))
+        tick.Invoke(backup, {Nothing, Nothing})
+        tick.Invoke(backup, {Nothing, Nothing})
+        backup.Timer1.Stop()
+        File.Delete("bhsbackup.vpn")
+        Dim starts = My.MyProject.Forms.Dialog1.statustext.Text.Split({"Starting Backup"}, StringSplitOptions.None).Length - 1
+        Check(starts = 1, "backup started " & starts & " times")
     End Sub
 End Module

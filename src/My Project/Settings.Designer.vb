@@ -38,6 +38,38 @@ Namespace My
                 Return CType(Me("SmtpHost"), String)
             End Get
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("Vpnconnect")> _
+        Public ReadOnly Property VpnUser() As String
+            Get
+                Return CType(Me("VpnUser"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("YOUR_VPN_PASSWORD")> _
+        Public ReadOnly Property VpnPassword() As String
+            Get
+                Return CType(Me("VpnPassword"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("autosender@mailer.example")> _
+        Public ReadOnly Property SmtpUser() As String
+            Get
+                Return CType(Me("SmtpUser"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("YOUR_PASSWORD")> _
+        Public ReadOnly Property SmtpPassword() As String
+            Get
+                Return CType(Me("SmtpPassword"), String)
+            End Get
+        End Property
     End Class
 End Namespace
 
