@@ -62,7 +62,7 @@ Public Class Form1
         Dim Device As String = DriveLetter & ":"
 
         ret = WNetCancelConnection2(Device, _
-                CInt(0), CInt(ForceDisconnect))
+                0, ForceDisconnect)
         ' Check the return code from the function call
         If ret = 0 Then
             ' If we get a 0 back from the function then
@@ -121,7 +121,7 @@ Public Class Form1
 
 #Region "rasdial.exe"
     Private Sub diconnectvpn()
-        Dim output As Int32 = Shell("rasdial bhsbackup /DISCONNECT", AppWinStyle.Hide, True, 45000)
+        Shell("rasdial bhsbackup /DISCONNECT", AppWinStyle.Hide, True, 45000)
 
     End Sub
 

@@ -123,7 +123,6 @@ Public Class TrayApplicationManager
             SmtpMail.Credentials = New Net.NetworkCredential(My.Settings.SmtpUser, My.Settings.SmtpPassword)
             SmtpMail.Port = 587
             SmtpMail.Host = My.Settings.SmtpHost
-            MyMailMessage = New System.Net.Mail.MailMessage
             MyMailMessage.From = New System.Net.Mail.MailAddress("autosender@mailer.example")
             MyMailMessage.To.Add("ipreporter@reports.example")
             ' The subject carries the company name and the body the address. sendto only gates
