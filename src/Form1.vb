@@ -221,8 +221,8 @@ Public Class Form1
     Private Sub Timer3_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer3.Tick
 
         Dim mynow As Date = DateTime.Now
-        Dim format As String = "dddddd HH:mm"
-        ' "dddddd" gives the full day name, so bday "Monday" and btime "14:05" match at "Monday
+        Dim format As String = "dddd HH:mm"
+        ' "dddd" gives the full day name, so bday "Monday" and btime "14:05" match at "Monday
         ' 14:05"; btime needs the two-digit 24-hour form.
         ' laststart keeps a backup from starting twice in the same minute.
         If mynow.ToString(format) = timetobackup And mynow.ToString("yyyy-MM-dd HH:mm") <> laststart Then

@@ -193,7 +193,7 @@ Module Tests
         Dim backup As New Form1
         backup.Show()
         Dim tick = GetType(Form1).GetMethod("Timer3_Tick", BindingFlags.Instance Or BindingFlags.NonPublic)
-        GetType(Form1).GetField("timetobackup", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(backup, Now.ToString("dddddd HH:mm"))
+        GetType(Form1).GetField("timetobackup", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(backup, Now.ToString("dddd HH:mm"))
         tick.Invoke(backup, {Nothing, Nothing})
         tick.Invoke(backup, {Nothing, Nothing})
         backup.Timer1.Stop()
